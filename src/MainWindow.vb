@@ -326,18 +326,18 @@ Public Class MainWindow
         LocalDirectoryName = TextBoxDirectory.Text
 
         ' Path.GetDirectoryName gives Nothing for a drive root such as "c:\", so GetFullPath is
-        ' used instead. In every case DirectoryName ends with "\".
+        ' used instead. In every case DirectoryName ends with a directory separator.
         If Path.GetDirectoryName(LocalDirectoryName) = Nothing Then
             DirectoryName = Path.GetFullPath(LocalDirectoryName)
         Else
             ' A trailing separator makes GetFileName return "", so the text already names the
             ' folder.
             If Path.GetFileName(LocalDirectoryName) = "" Then
-                DirectoryName = Path.GetDirectoryName(LocalDirectoryName) + "\"
+                DirectoryName = Path.GetDirectoryName(LocalDirectoryName) + Path.DirectorySeparatorChar
             Else
                 ' Without a trailing separator the last segment is still treated as a folder.
                 ' "C:\Data\Gears" becomes "C:\Data\Gears\".
-                DirectoryName = Path.GetDirectoryName(LocalDirectoryName) + "\" + Path.GetFileName(LocalDirectoryName) + "\"
+                DirectoryName = Path.GetDirectoryName(LocalDirectoryName) + Path.DirectorySeparatorChar + Path.GetFileName(LocalDirectoryName) + Path.DirectorySeparatorChar
             End If
         End If
 
@@ -407,7 +407,7 @@ Public Class MainWindow
 
         Try
             'create file meta data
-            sr = New IO.StreamWriter(DirectoryName + "\" + FileName)
+            sr = New IO.StreamWriter(DirectoryName + Path.DirectorySeparatorChar + FileName)
             ' In DXF every entity starts with group code 0 followed by its type. Code 2 names the
             ' section, 10 and 20 are x and y, and 40 is a radius.
             sr.WriteLine("0")
