@@ -10,12 +10,16 @@ Public Class MainWindowTests
 
     Private ReadOnly Window As New MainWindow()
     Private ReadOnly Captions As New List(Of String)
+    Private ReadOnly Answers As New Queue(Of Action(Of Form))
+    Private WithEvents Dialogs As New Timer With {.Interval = 100}
 
     Public Sub New()
+        Dialogs.Start()
         Window.Show()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Dialogs.Stop()
         Window.Close()
     End Sub
 
@@ -30,19 +34,18 @@ Public Class MainWindowTests
         Window.TextBoxFileName.Focus()
     End Sub
 
-    ' Each action answers one modal dialog, in the order they open; their captions are kept.
+    ' Each action answers one modal dialog, in the order they open; a dialog that no action is
+    ' left for is closed. Every dialog's caption is kept.
     Private Sub WhenModal(ByVal ParamArray Actions() As Action(Of Form))
-        Dim Queue As New Queue(Of Action(Of Form))(Actions)
-        Dim T As New Timer With {.Interval = 100}
-        AddHandler T.Tick, Sub()
-                               Dim Top = Application.OpenForms(Application.OpenForms.Count - 1)
-                               If Top Is Window Then Exit Sub
-                               If Queue.Count = 0 Then T.Stop() : Top.Close() : Exit Sub
-                               Captions.Add(Top.Text)
-                               Queue.Dequeue()(Top)
-                               If Queue.Count = 0 Then T.Stop()
-                           End Sub
-        T.Start()
+        Array.ForEach(Actions, AddressOf Answers.Enqueue)
+    End Sub
+
+    Private Sub Dialogs_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Dialogs.Tick
+        If Application.OpenForms.Count = 0 Then Exit Sub
+        Dim Top = Application.OpenForms(Application.OpenForms.Count - 1)
+        If TypeOf Top Is MainWindow Then Exit Sub
+        Captions.Add(Top.Text)
+        If Answers.Count = 0 Then Top.Close() Else Answers.Dequeue()(Top)
     End Sub
 
     Private Shared Function Press(ByVal Text As String) As Action(Of Form)
