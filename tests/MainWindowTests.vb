@@ -23,8 +23,8 @@ Public Class MainWindowTests
         Window.Close()
     End Sub
 
-    Private Function Gear(ByVal Name As String) As Zahnrad
-        Return CType(GetType(MainWindow).GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Window), Zahnrad)
+    Private Shared Function Gear(ByVal Main As MainWindow, ByVal Name As String) As Zahnrad
+        Return CType(GetType(MainWindow).GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main), Zahnrad)
     End Function
 
     ' Types Text into Box and leaves it for the file name box, which has no Leave handler.
@@ -61,7 +61,7 @@ Public Class MainWindowTests
         AddHandler T.Tick, Sub()
                                T.Stop()
                                Dim Main = CType(Application.OpenForms(0), MainWindow)
-                               Dim G = CType(GetType(MainWindow).GetField("Zahnrad2", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main), Zahnrad)
+                               Dim G = Gear(Main, "Zahnrad2")
                                Seen.AddRange({Main.Text, Main.TextBoxModule.Text, Main.TextBoxGear1Teeth.Text, Main.TextBoxGear2Teeth.Text,
                                               Main.TextBoxGear1Offset.Text, Main.TextBoxGear1Points.Text, Main.TextBoxDirectory.Text, CStr(G.Modul * G.ZaehneZahl)})
                                Main.Close()
@@ -78,9 +78,9 @@ Public Class MainWindowTests
         Type(Window.TextBoxGear2Points, "5")
         Window.ButtonDraw.PerformClick()
         ' GeneratePoints sizes Punkte to (nPunkte + 1) * 2 * (ZaehneZahl + 1) + 1 rows.
-        Assert.Equal(101 * 2 * 13 + 1, Gear("Zahnrad1").Punkte.GetLength(0))
-        Assert.Equal(6 * 2 * 11 + 1, Gear("Zahnrad2").Punkte.GetLength(0))
-        Assert.InRange(Gear("Zahnrad1").KopfkreisDurchmesser, 139.99, 140.01)
+        Assert.Equal(101 * 2 * 13 + 1, Gear(Window, "Zahnrad1").Punkte.GetLength(0))
+        Assert.Equal(6 * 2 * 11 + 1, Gear(Window, "Zahnrad2").Punkte.GetLength(0))
+        Assert.InRange(Gear(Window, "Zahnrad1").KopfkreisDurchmesser, 139.99, 140.01)
     End Sub
 
     <Fact>
@@ -88,8 +88,8 @@ Public Class MainWindowTests
         For Each C In {({"0", "0.01"}), ({"150", "100.0"}), ({"abc", "1.0"}), ({"2.5", "2.5"})}
             Type(Window.TextBoxModule, C(0))
             Assert.Equal(C(1), Window.TextBoxModule.Text)
-            Assert.Equal(CDbl(C(1)), Gear("Zahnrad1").Modul)
-            Assert.Equal(CDbl(C(1)), Gear("Zahnrad2").Modul)
+            Assert.Equal(CDbl(C(1)), Gear(Window, "Zahnrad1").Modul)
+            Assert.Equal(CDbl(C(1)), Gear(Window, "Zahnrad2").Modul)
         Next
     End Sub
 
@@ -99,7 +99,7 @@ Public Class MainWindowTests
             Type(Box1, C(0))
             Type(Box2, C(0))
             Assert.Equal({C(1), C(1)}, {Box1.Text, Box2.Text})
-            Assert.Equal({CInt(C(1)), CInt(C(1))}, {Value(Gear("Zahnrad1")), Value(Gear("Zahnrad2"))})
+            Assert.Equal({CInt(C(1)), CInt(C(1))}, {Value(Gear(Window, "Zahnrad1")), Value(Gear(Window, "Zahnrad2"))})
         Next
     End Sub
 
@@ -114,8 +114,8 @@ Public Class MainWindowTests
         For Each C In {({"-2", "-1.0"}), ({"2", "1.0"}), ({"x", "0.0"}), ({"0.3", "0.3"})}
             Type(Window.TextBoxGear1Offset, C(0))
             Assert.Equal(C(1), Window.TextBoxGear1Offset.Text)
-            Assert.Equal(CDbl(C(1)), Gear("Zahnrad1").VerschiebungsFaktor)
-            Assert.Equal(-CDbl(C(1)), Gear("Zahnrad2").VerschiebungsFaktor)
+            Assert.Equal(CDbl(C(1)), Gear(Window, "Zahnrad1").VerschiebungsFaktor)
+            Assert.Equal(-CDbl(C(1)), Gear(Window, "Zahnrad2").VerschiebungsFaktor)
             Assert.Equal(-CDbl(C(1)), CDbl(Window.TextBoxGear2Offset.Text))
         Next
     End Sub
