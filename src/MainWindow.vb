@@ -123,6 +123,7 @@ Public Class MainWindow
         Next
 
         e.Graphics.DrawPolygon(myPen, myPoints)
+        myPen.Dispose()
 
     End Sub
 
@@ -383,9 +384,8 @@ Public Class MainWindow
     End Sub
 
     ''' <summary>
-    ''' The exported coordinates come from Punkte as it was filled by the last Paint, because this
-    ''' function does not regenerate it. Parameter edits made since the last redraw are not
-    ''' exported. DirectoryName and FileName must already be set by ButtonSaveDXF_Click. Returns 1
+    ''' Repaints first, so Paint refills Punkte from the current parameters and the export matches
+    ''' the screen. DirectoryName and FileName must already be set by ButtonSaveDXF_Click. Returns 1
     ''' on success, or 0 after showing the error.
     ''' </summary>
     Public Function WriteDXF(ByVal Zahn1 As Zahnrad, ByVal Zahn2 As Zahnrad) As Integer
@@ -400,6 +400,7 @@ Public Class MainWindow
         Dim x2, y2 As Double
 
 
+        Me.Refresh()
         Str1 = CDbl(Zahn1.ZaehneZahl) / CDbl(20 + Zahn1.ZaehneZahl)
         Str2 = CDbl(Zahn2.ZaehneZahl) / CDbl(20 + Zahn2.ZaehneZahl)
 
@@ -423,7 +424,7 @@ Public Class MainWindow
             sr.WriteLine("20")
             sr.WriteLine("0")
             sr.WriteLine("40")
-            sr.WriteLine(Zahn1.Modul * Str1)
+            sr.WriteLine((Zahn1.Modul * Str1).ToString(Globalization.CultureInfo.InvariantCulture))
 
             sr.WriteLine("0")
             sr.WriteLine("POLYLINE")
@@ -441,9 +442,9 @@ Public Class MainWindow
 
                 sr.WriteLine("VERTEX")
                 sr.WriteLine("10")
-                sr.WriteLine(x1)
+                sr.WriteLine(x1.ToString(Globalization.CultureInfo.InvariantCulture))
                 sr.WriteLine("20")
-                sr.WriteLine(y1)
+                sr.WriteLine(y1.ToString(Globalization.CultureInfo.InvariantCulture))
                 ' This "0" is the code that introduces the next VERTEX, or SEQEND after the last
                 ' one. Removing it breaks the entity sequence.
                 sr.WriteLine("0")
@@ -464,9 +465,9 @@ Public Class MainWindow
                 y2 = -sa2 * Zahn2.Punkte(ib, 0) + cs2 * Zahn2.Punkte(ib, 1)
                 sr.WriteLine("VERTEX")
                 sr.WriteLine("10")
-                sr.WriteLine(x2)
+                sr.WriteLine(x2.ToString(Globalization.CultureInfo.InvariantCulture))
                 sr.WriteLine("20")
-                sr.WriteLine(y2)
+                sr.WriteLine(y2.ToString(Globalization.CultureInfo.InvariantCulture))
                 sr.WriteLine("0")
             Next
 
@@ -477,11 +478,11 @@ Public Class MainWindow
             sr.WriteLine("CIRCLE")
             sr.WriteLine("10")
             ' The second circle is centred on gear 2 at the same x shift.
-            sr.WriteLine(0.5 * (Zahn1.ZaehneZahl + Zahn2.ZaehneZahl) * Zahn1.Modul)
+            sr.WriteLine((0.5 * (Zahn1.ZaehneZahl + Zahn2.ZaehneZahl) * Zahn1.Modul).ToString(Globalization.CultureInfo.InvariantCulture))
             sr.WriteLine("20")
             sr.WriteLine("0")
             sr.WriteLine("40")
-            sr.WriteLine(Zahn1.Modul * Str2)
+            sr.WriteLine((Zahn1.Modul * Str2).ToString(Globalization.CultureInfo.InvariantCulture))
 
             sr.WriteLine("0")
             sr.WriteLine("ENDSEC")

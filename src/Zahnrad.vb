@@ -177,7 +177,7 @@ Public Class Zahnrad
         W.WriteLine("20")
         W.WriteLine("0")
         W.WriteLine("40")
-        W.WriteLine(Modul)
+        W.WriteLine(Modul.ToString(Globalization.CultureInfo.InvariantCulture))
         W.WriteLine("0")
         W.WriteLine("POLYLINE")
         W.WriteLine("70")
@@ -188,9 +188,9 @@ Public Class Zahnrad
         For K = 0 To 2 * (nPunkte + 1) * ZaehneZahl
             W.WriteLine("VERTEX")
             W.WriteLine("10")
-            W.WriteLine(Punkte(K, 0))
+            W.WriteLine(Punkte(K, 0).ToString(Globalization.CultureInfo.InvariantCulture))
             W.WriteLine("20")
-            W.WriteLine(Punkte(K, 1))
+            W.WriteLine(Punkte(K, 1).ToString(Globalization.CultureInfo.InvariantCulture))
             W.WriteLine("0")
         Next
         W.WriteLine("SEQEND")
@@ -298,11 +298,11 @@ Public Class Zahnrad
         Next
         Dim U As Integer
         For U = 0 To 2 * (nPunkte + 1) * (-ZaehneZahl)
-            F.WriteLine(CStr(Punkte(U, 0)) & ", " & (CStr(Punkte(U, 1))))
+            F.WriteLine(Punkte(U, 0).ToString(Globalization.CultureInfo.InvariantCulture) & ", " & (Punkte(U, 1).ToString(Globalization.CultureInfo.InvariantCulture)))
         Next
         Dim Q As Integer
         For Q = 0 To 2 * (nPunkte + 1) * (-ZaehneZahl)
-            F.WriteLine(CStr(Punkte(Q, 0)) & ", " & (CStr(Punkte(Q, 1))))
+            F.WriteLine(Punkte(Q, 0).ToString(Globalization.CultureInfo.InvariantCulture) & ", " & (Punkte(Q, 1).ToString(Globalization.CultureInfo.InvariantCulture)))
         Next
         F.Close()
         Return (1)

@@ -143,9 +143,18 @@ Public Class MainWindowTests
         Dim Folder = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(Folder)
         Window.TextBoxDirectory.Text = Folder
+        ' Gear 1's teeth are raised and saved without Redraw, under a culture with a decimal comma.
+        Type(Window.TextBoxGear1Teeth, "20")
+        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         WhenModal(Press("OK"), Press("OK"), Press("OK"))
-        Window.ButtonSaveDXF.PerformClick()
+        Try
+            Window.ButtonSaveDXF.PerformClick()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
         Dim Lines = File.ReadAllLines(Path.Combine(Folder, "Gear.dxf"))
+        Assert.DoesNotContain(Lines, Function(L) L.Contains(","))
         Window.ButtonSaveDXF.PerformClick()
         Assert.Equal({" ", "File does exist!", " "}, Captions)
         Assert.Equal({"SECTION", "ENTITIES"}, {Lines(1), Lines(3)})
@@ -155,7 +164,7 @@ Public Class MainWindowTests
         ' Two closed polylines of 2 * (nPunkte + 1) * z + 1 vertices each.
         Assert.Equal(2, Lines.Count(Function(L) L = "POLYLINE"))
         Assert.Equal(2, Lines.Count(Function(L) L = "70"))
-        Assert.Equal(2 * (2 * 101 * 10 + 1), Lines.Count(Function(L) L = "VERTEX"))
+        Assert.Equal((2 * 101 * 20 + 1) + (2 * 101 * 10 + 1), Lines.Count(Function(L) L = "VERTEX"))
 
         Captions.Clear()
         Window.TextBoxDirectory.Text = Path.Combine(Folder, "missing")

@@ -7,13 +7,19 @@ Public Class ZahnradTests
     Public Sub WriteDXFWritesOneGearsCircleAndClosedOutline()
         Dim Gear As New Zahnrad(2, 20, 10)
         Gear.GeneratePoints()
-        Gear.WriteDXF()
+        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Gear.WriteDXF()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
         Dim Lines = File.ReadAllLines("C:\ToothedGear.dxf")
         Assert.Equal({"SECTION", "ENTITIES", "CIRCLE"}, {Lines(1), Lines(3), Lines(5)})
         Assert.Equal({"40", "2"}, {Lines(10), Lines(11)})
         Assert.Equal({"POLYLINE", "70", "1"}, {Lines(13), Lines(14), Lines(15)})
         Assert.Equal(2 * 11 * 20 + 1, Lines.Count(Function(L) L = "VERTEX"))
-        Assert.Equal(CStr(Gear.Punkte(0, 0)), Lines(19))
+        Assert.Equal(Gear.Punkte(0, 0).ToString(Globalization.CultureInfo.InvariantCulture), Lines(19))
         Assert.Equal({"SEQEND", "0", "ENDSEC", "0", "EOF"}, Lines.Skip(Lines.Length - 5))
     End Sub
 
@@ -29,7 +35,7 @@ Public Class ZahnradTests
         Next
         Dim Lines = File.ReadAllLines("C:\Testfile.txt")
         For I = 0 To Count - 1
-            Assert.Equal(CStr(Gear.Punkte(I, 0)) & ", " & CStr(Gear.Punkte(I, 1)), Lines(I))
+            Assert.Equal(Gear.Punkte(I, 0).ToString(Globalization.CultureInfo.InvariantCulture) & ", " & Gear.Punkte(I, 1).ToString(Globalization.CultureInfo.InvariantCulture), Lines(I))
         Next
     End Sub
 End Class
