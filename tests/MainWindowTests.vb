@@ -145,14 +145,8 @@ Public Class MainWindowTests
         Window.TextBoxDirectory.Text = Folder
         ' Gear 1's teeth are raised and saved without Redraw, under a culture with a decimal comma.
         Type(Window.TextBoxGear1Teeth, "20")
-        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         WhenModal(Press("OK"), Press("OK"), Press("OK"))
-        Try
-            Window.ButtonSaveDXF.PerformClick()
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = Culture
-        End Try
+        ZahnradTests.UnderGerman(AddressOf Window.ButtonSaveDXF.PerformClick)
         Dim Lines = File.ReadAllLines(Path.Combine(Folder, "Gear.dxf"))
         Assert.DoesNotContain(Lines, Function(L) L.Contains(","))
         Window.ButtonSaveDXF.PerformClick()

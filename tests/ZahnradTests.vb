@@ -3,17 +3,22 @@ Imports WindowsApplication1
 
 Public Class ZahnradTests
 
+    ' Runs Work under de-DE, whose decimal separator is a comma, and restores the culture after.
+    Friend Shared Sub UnderGerman(ByVal Work As Action)
+        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Work()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
+    End Sub
+
     <Fact>
     Public Sub WriteDXFWritesOneGearsCircleAndClosedOutline()
         Dim Gear As New Zahnrad(2, 20, 10)
         Gear.GeneratePoints()
-        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-        Try
-            Gear.WriteDXF()
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = Culture
-        End Try
+        UnderGerman(AddressOf Gear.WriteDXF)
         Dim Lines = File.ReadAllLines("C:\ToothedGear.dxf")
         Assert.Equal({"SECTION", "ENTITIES", "CIRCLE"}, {Lines(1), Lines(3), Lines(5)})
         Assert.Equal({"40", "2"}, {Lines(10), Lines(11)})
