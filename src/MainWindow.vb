@@ -60,7 +60,7 @@ Public Class MainWindow
         xc = CInt(GroupBox3.Size.Width + d / 2)
         yc = sender.Height / 2
 
-        ' (z1+z2)*m is twice the centre spacing used at 74. g is the larger of the two z*m
+        ' (z1+z2)*m is twice the centre spacing used for CenterGear2. g is the larger of the two z*m
         ' products, which is used for the vertical fit.
         gx = (Zahnrad1.ZaehneZahl + Zahnrad2.ZaehneZahl) * Zahnrad1.Modul
         g = Math.Max(Zahnrad1.ZaehneZahl, Zahnrad2.ZaehneZahl) * Zahnrad1.Modul
@@ -77,10 +77,10 @@ Public Class MainWindow
         CenterGear1 = New Integer(1) {CInt(xc - Zoom * gx * 0.5 + Zoom * 0.5 * Zahnrad1.ZaehneZahl * Zahnrad1.Modul), yc}
         CenterGear2 = New Integer(1) {CInt(CenterGear1(0) + Zoom * 0.5 * (Zahnrad1.ZaehneZahl + Zahnrad2.ZaehneZahl) * Zahnrad1.Modul), yc}
 
-        ' 4.7123889 is 3*pi/2 radians. WriteDXF repeats it at 394.
+        ' 4.7123889 is 3*pi/2 radians. WriteDXF repeats it for gear 1.
         DrawZahnrad(e, Zahnrad1, CenterGear1, 4.7123889, Zoom)
         ' 180/z2 degrees is half of one tooth pitch (360/z2), so gear 2's teeth sit in gear 1's
-        ' gaps. With z2 = 10 the rotation is 108 degrees. WriteDXF uses the same angle at 415 so
+        ' gaps. With z2 = 10 the rotation is 108 degrees. WriteDXF uses the same angle for gear 2 so
         ' the export matches the screen.
         DrawZahnrad(e, Zahnrad2, CenterGear2, 3.1415926 * (90 + 180 / Zahnrad2.ZaehneZahl) / 180, Zoom)
 
@@ -92,7 +92,7 @@ Public Class MainWindow
 
         Dim myPen As Pen = New Pen(Drawing.Color.Black, 1)
 
-        ' The array has 2*(nPunkte+1)*|ZaehneZahl| + 1 slots, and the loop at 106 fills every one
+        ' The array has 2*(nPunkte+1)*|ZaehneZahl| + 1 slots, and the loop below fills every one
         ' of them. Zahnr.Punkte must have at least that many rows. With nPunkte = 100 and 10 teeth
         ' that is 2021 points. Math.Abs keeps the size positive for the negative tooth counts that
         ' take the internal branch in Paint.
