@@ -9,7 +9,7 @@ Public Class MainWindow
     Dim DirectoryName As String
     Dim Zahnrad2 As Zahnrad
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MainWindow_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Zahnrad1 = New Zahnrad(CDbl(TextBoxModule.Text), CDbl(TextBoxGear1Teeth.Text), 100)
         Zahnrad2 = New Zahnrad(CDbl(TextBoxModule.Text), CDbl(TextBoxGear2Teeth.Text), 100)
@@ -19,7 +19,7 @@ Public Class MainWindow
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDraw.Click
+    Private Sub ButtonDraw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDraw.Click
         ' Refresh triggers Paint, which regenerates both point sets from the current parameters.
         Me.Refresh()
     End Sub
@@ -296,7 +296,7 @@ Public Class MainWindow
 
     End Sub
 
-    Private Sub TextBoxGear2Points_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxGear2Points.Leave, TextBoxGear2Points.Leave
+    Private Sub TextBoxGear2Points_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBoxGear2Points.Leave
         If IsNothing(Zahnrad2) Then Exit Sub
         If IsNumeric(TextBoxGear2Points.Text) Then
             If CDbl(TextBoxGear2Points.Text) < 1 Then
