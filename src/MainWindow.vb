@@ -390,7 +390,7 @@ Public Class MainWindow
     ''' </summary>
     Public Function WriteDXF(ByVal Zahn1 As Zahnrad, ByVal Zahn2 As Zahnrad) As Integer
 
-        Dim Str1, Str2 As Double
+        Dim St1, St2 As Double
         Dim sr As IO.StreamWriter
         Dim i As Integer
         Dim ta1, sa1, cs1 As Double
@@ -401,8 +401,8 @@ Public Class MainWindow
 
 
         Me.Refresh()
-        Str1 = CDbl(Zahn1.ZaehneZahl) / CDbl(20 + Zahn1.ZaehneZahl)
-        Str2 = CDbl(Zahn2.ZaehneZahl) / CDbl(20 + Zahn2.ZaehneZahl)
+        St1 = CDbl(Zahn1.ZaehneZahl) / CDbl(20 + Zahn1.ZaehneZahl)
+        St2 = CDbl(Zahn2.ZaehneZahl) / CDbl(20 + Zahn2.ZaehneZahl)
 
         sr = Nothing
 
@@ -424,7 +424,7 @@ Public Class MainWindow
             sr.WriteLine("20")
             sr.WriteLine("0")
             sr.WriteLine("40")
-            sr.WriteLine((Zahn1.Modul * Str1).ToString(Globalization.CultureInfo.InvariantCulture))
+            sr.WriteLine((Zahn1.Modul * St1).ToString(Globalization.CultureInfo.InvariantCulture))
 
             sr.WriteLine("0")
             sr.WriteLine("POLYLINE")
@@ -482,7 +482,7 @@ Public Class MainWindow
             sr.WriteLine("20")
             sr.WriteLine("0")
             sr.WriteLine("40")
-            sr.WriteLine((Zahn1.Modul * Str2).ToString(Globalization.CultureInfo.InvariantCulture))
+            sr.WriteLine((Zahn1.Modul * St2).ToString(Globalization.CultureInfo.InvariantCulture))
 
             sr.WriteLine("0")
             sr.WriteLine("ENDSEC")

@@ -37,10 +37,10 @@ Public Class Zahnrad
         Dim Start1, Start2 As Double
         Dim Winkel, Radius As Double
         Dim Temp As Double
-        Dim Temp1 As Integer
+        Dim Schritte As Integer
         Dim Drehwinkel As Double
         Dim GVR1(), GVR2() As Double
-        Temp1 = 1000
+        Schritte = 1000
         ReDim GVR1(nPunkte)
         ReDim GVR2(nPunkte)
         ReDim Punkte(nPunkte * 2 * (ZaehneZahl + 1), 1)
@@ -70,7 +70,7 @@ Public Class Zahnrad
         Mittelpunkt2(1) = Mittelpunkt1(1)
         ' Both starts are negative here, so after 1000 steps the flank points reach -Start2 and
         ' -Start1, the mirrored positions.
-        Dim DeltaR As Double = Abs(Start1 + Start2) / Temp1
+        Dim DeltaR As Double = Abs(Start1 + Start2) / Schritte
         ' Rolling without slip: rack travel DeltaR turns the gear by DeltaR over the pitch radius
         ' m·z/2. Example m=2, z=20: DeltaW = DeltaR/20 radians.
         Dim DeltaW As Double = 2 * DeltaR / (Modul * ZaehneZahl)
@@ -88,7 +88,7 @@ Public Class Zahnrad
         Next
         Dim L As Integer
         Dim Y As Integer
-        For L = 0 To Temp1
+        For L = 0 To Schritte
             Winkel = L * DeltaW
             Mittelpunkt1(0) = Start1 + L * DeltaR
             Mittelpunkt2(0) = Start2 + L * DeltaR
@@ -214,11 +214,11 @@ Public Class Zahnrad
         Dim Start1, Start2 As Double
         Dim Winkel, Radius As Double
         Dim Temp As Double
-        Dim Temp1 As Integer
+        Dim Schritte As Integer
         Dim Drehwinkel As Double
         Dim GVR1(), GVR2() As Double
         Dim F As IO.StreamWriter
-        Temp1 = 1000
+        Schritte = 1000
         ReDim GVR1(nPunkte)
         ReDim GVR2(nPunkte)
         F = New IO.StreamWriter("C:\Testfile.txt")
@@ -242,7 +242,7 @@ Public Class Zahnrad
         Start2 = Mittelpunkt2(0)
         Mittelpunkt2(1) = Mittelpunkt1(1)
         ' Half the external travel, since only flank 1 is generated here.
-        Dim DeltaR As Double = (Abs(Start1 + Start2) / Temp1) / 2
+        Dim DeltaR As Double = (Abs(Start1 + Start2) / Schritte) / 2
         Dim DeltaW As Double = 2 * DeltaR / (Modul * (-ZaehneZahl))
         Dim TempRadius As Double
         Dim DeltaP As Double = (ZahnHoehe) / nPunkte
@@ -254,7 +254,7 @@ Public Class Zahnrad
         Next
         Dim L As Integer
         Dim Y As Integer
-        For L = 0 To Temp1
+        For L = 0 To Schritte
             Winkel = L * DeltaW
             Mittelpunkt1(0) = Start1 + L * DeltaR
             Mittelpunkt2(0) = Start2 + L * DeltaR
