@@ -105,7 +105,7 @@ Public Class MainWindow
 
         ' The centre circle's radius is Modul*z/(20+z), which is always less than one module. For
         ' z = 10 and Modul = 10 it is 10/3.
-        St = CDbl(Zahnr.ZaehneZahl) / CDbl(20 + Zahnr.ZaehneZahl)
+        St = Zahnr.ZaehneZahl / (20 + Zahnr.ZaehneZahl)
 
         cx = CInt(Center(0) - Zoom * Zahnr.Modul * St)
         cy = CInt(Center(1) - Zoom * Zahnr.Modul * St)
@@ -346,7 +346,7 @@ Public Class MainWindow
             ' Dir returns "" when nothing matches, so an existing file prompts before it is
             ' overwritten.
             If Dir(DirectoryName + FileName) <> "" Then
-                If (MsgBox("Overwrite " + DirectoryName & FileName & " ?", MsgBoxStyle.OkCancel, "File does exist!") = MsgBoxResult.Ok) = True Then
+                If MsgBox("Overwrite " + DirectoryName & FileName & " ?", MsgBoxStyle.OkCancel, "File does exist!") = MsgBoxResult.Ok Then
                     If WriteDXF(Zahnrad1, Zahnrad2) Then
                         MessageBox.Show("File successfully saved!", " ")
                     End If
@@ -375,10 +375,7 @@ Public Class MainWindow
             .SelectedPath = "c:\"
             .Description = "Select the destination directory"
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
-                ' FileName is reused here for the folder, but ButtonSaveDXF_Click reloads it from
-                ' TextBoxFileName before writing.
-                FileName = .SelectedPath
-                TextBoxDirectory.Text = FileName
+                TextBoxDirectory.Text = .SelectedPath
             End If
         End With
     End Sub
@@ -401,8 +398,8 @@ Public Class MainWindow
 
 
         Me.Refresh()
-        St1 = CDbl(Zahn1.ZaehneZahl) / CDbl(20 + Zahn1.ZaehneZahl)
-        St2 = CDbl(Zahn2.ZaehneZahl) / CDbl(20 + Zahn2.ZaehneZahl)
+        St1 = Zahn1.ZaehneZahl / (20 + Zahn1.ZaehneZahl)
+        St2 = Zahn2.ZaehneZahl / (20 + Zahn2.ZaehneZahl)
 
         sr = Nothing
 
@@ -502,9 +499,7 @@ Public Class MainWindow
     End Function
 
     Function MyDocsPath() As String
-        Dim ThePath As String
-        ThePath = My.Computer.FileSystem.SpecialDirectories.MyDocuments
-        Return ThePath
+        Return My.Computer.FileSystem.SpecialDirectories.MyDocuments
     End Function
 
 
